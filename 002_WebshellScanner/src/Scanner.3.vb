@@ -20,7 +20,7 @@ Partial Friend Class Scanner
         Dim Upd As New Update.AutoUpdate  '引用Update文件
         Dim GetSiteUp As String
         GetSiteUp = "http://update.talmetec.example/"
-        If (Upd.AutoUpdate(strOption, GetSiteUp)) Then
+        If (Upd.CheckUpdate(strOption, GetSiteUp)) Then
             Me.Dispose()
             Application.Exit()
         End If

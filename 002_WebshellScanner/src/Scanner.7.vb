@@ -6,7 +6,7 @@ Imports System.Management
 Partial Friend Class Scanner
     Inherits System.Windows.Forms.Form
 
-    Private Delegate Sub ScanEventHandler(ByVal strAction As String)
+    Public Delegate Sub ScanEventHandler(ByVal strAction As String)
     Private Sub GetDriveType(ByVal strRoot As String)
 
         Dim aryDriveInfo() As System.IO.DriveInfo = System.IO.DriveInfo.GetDrives()
