@@ -112,7 +112,7 @@ Partial Friend Class Scanner
             cboDrive.Enabled = False
             cboMenuDrive.Enabled = False
             btnBrowse.Enabled = True
-            BrowseToolStripMenuItem.Enabled = False
+            BrowseToolStripMenuItem.Enabled = True
             'Button scan text
             btnScan.Enabled = False
             ScanToolStripMenuItem.Enabled = False

@@ -27,7 +27,8 @@ namespace System.Management {
 
         public void Get() {
             Mono.Unix.Native.Statvfs stat;
-            if (Mono.Unix.Native.Syscall.statvfs(drive, out stat) != 0) {
+            // The logical disk is the mount that holds the device id, found as DriveInfo finds it.
+            if (Mono.Unix.Native.Syscall.statvfs(new IO.DriveInfo(drive).Name, out stat) != 0) {
                 throw new InvalidOperationException("Not found: " + drive);
             }
             fileSystemId = stat.f_fsid;

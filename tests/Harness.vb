@@ -1,0 +1,93 @@
+Imports System.Net
+Imports System.Reflection
+
+''' <summary>
+''' Opens the scanner as the program does and answers its dialogs, so that no test waits on a person.
+''' </summary>
+Friend Module Harness
+
+    ''' <summary>The folder the runner and the program run from: Result.html is written here.</summary>
+    Friend ReadOnly ProgramFolder As String = AppDomain.CurrentDomain.BaseDirectory
+
+    ''' <summary>The repository, found upwards from the tests' folder.</summary>
+    Friend ReadOnly Property RepositoryFolder As String
+        Get
+            Dim strFolder = ProgramFolder
+            Do Until Directory.Exists(Path.Combine(strFolder, "stubs"))
+                strFolder = Path.GetDirectoryName(strFolder.TrimEnd("/"c))
+            Loop
+            Return strFolder
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Pumps the messages of the test's thread until the condition holds; fails after the time.
+    ''' </summary>
+    Friend Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal intSeconds As Integer = 60)
+        Dim dtmEnd = Now.AddSeconds(intSeconds)
+        Do Until condition()
+            If Now > dtmEnd Then Throw New TimeoutException("The condition did not hold in time.")
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Opens the Scanner form as the program opens it and waits for its update check, which has no
+    ''' update site in the tests, to report its failure; the box is answered and its text kept.
+    ''' </summary>
+    Friend Function OpenScanner(ByRef strUpdateBox As String) As Scanner
+        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:9")
+        Dim frm As New Scanner()
+        Using dlg As New Dialogs(Function(f) DialogResult.OK)
+            frm.Show()
+            WaitFor(Function() dlg.Texts.Count > 0)
+            strUpdateBox = dlg.Texts(0)
+        End Using
+        Return frm
+    End Function
+
+    Friend Function OpenScanner() As Scanner
+        Return OpenScanner(Nothing)
+    End Function
+
+End Module
+
+''' <summary>
+''' While it lives, answers every modal dialog that opens, on any thread, with what the answer
+''' function gives for it (None leaves it open), and keeps the texts of the message boxes.
+''' </summary>
+Friend Class Dialogs
+    Implements IDisposable
+
+    Public ReadOnly Texts As New List(Of String)
+    Private ReadOnly mfncAnswer As Func(Of Form, DialogResult)
+    Private WithEvents mtmrPoll As New Timer With {.Interval = 50}
+
+    Public Sub New(ByVal fncAnswer As Func(Of Form, DialogResult))
+        mfncAnswer = fncAnswer
+        mtmrPoll.Start()
+    End Sub
+
+    ''' <summary>The text of a message box (Mono's MessageBoxForm), or the title of another dialog.</summary>
+    Public Shared Function TextOf(ByVal frm As Form) As String
+        Dim fld = frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Return If(fld Is Nothing, frm.Text, CStr(fld.GetValue(frm)))
+    End Function
+
+    Private Sub mtmrPoll_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mtmrPoll.Tick
+        For Each frm In Application.OpenForms.Cast(Of Form)().ToArray()
+            If Not frm.Modal OrElse frm.IsDisposed Then Continue For
+            Dim dlgAnswer = mfncAnswer(frm)
+            If dlgAnswer = DialogResult.None Then Continue For
+            SyncLock Texts
+                Texts.Add(TextOf(frm))
+            End SyncLock
+            frm.Invoke(Sub() frm.DialogResult = dlgAnswer)
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mtmrPoll.Dispose()
+    End Sub
+End Class
