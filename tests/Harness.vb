@@ -91,3 +91,67 @@ Friend Class Dialogs
         mtmrPoll.Dispose()
     End Sub
 End Class
+
+''' <summary>Folders of sample files for the scans, and the scans' results.</summary>
+Friend Module Samples
+
+    ''' <summary>
+    ''' Makes a new folder with the given files, name and content in turn; a name ending in "/" is a
+    ''' folder. Signature text is written in pieces, as the scanner's own code keeps it.
+    ''' </summary>
+    Friend Function MakeFolder(ByVal ParamArray astrFiles() As String) As String
+        Dim strFolder = Path.Combine(Path.GetTempPath(), "wss-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(strFolder)
+        For i = 0 To astrFiles.Length - 1 Step 2
+            Dim strPath = Path.Combine(strFolder, astrFiles(i))
+            If strPath.EndsWith("/") Then
+                Directory.CreateDirectory(strPath)
+            Else
+                Directory.CreateDirectory(Path.GetDirectoryName(strPath))
+                File.WriteAllText(strPath, astrFiles(i + 1))
+            End If
+        Next
+        Return strFolder
+    End Function
+
+    ''' <summary>Chooses the folder through Browse in folder mode, as a user does, and scans it.</summary>
+    Friend Sub ScanInFolderMode(ByVal frm As Scanner, ByVal strFolder As String)
+        frm.rbtFolder.PerformClick()
+        frm.FolderBrowserDialog1.SelectedPath = strFolder
+        ' The folder dialog keeps the path it was given when it is closed.
+        Using dlg As New Dialogs(Function(f) DialogResult.Cancel)
+            frm.btnBrowse.PerformClick()
+        End Using
+        frm.btnScan.PerformClick()
+    End Sub
+
+    ''' <summary>Result.html beside the program, read as the gb2312 it is written in.</summary>
+    Friend Function ReadReport() As String
+        Return File.ReadAllText(Path.Combine(ProgramFolder, "Result.html"), Text.Encoding.GetEncoding("gb2312"))
+    End Function
+
+    ''' <summary>The report's rows (after the path cell) for the file or folder of that name.</summary>
+    Friend Function RowsFor(ByVal strReport As String, ByVal strName As String) As String()
+        Return strReport.Split({"<tr><td>"}, StringSplitOptions.None).
+            Where(Function(r) r.Contains("</td>") AndAlso r.Substring(0, r.IndexOf("</td>")).TrimEnd("\"c).EndsWith("/" & strName)).
+            Select(Function(r) r.Substring(r.IndexOf("</td>"))).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Scans a folder of the given files with the file types that setTypes sets; hands back the
+    ''' report, the serious list and the counters (folders, to scan, serious, doubtful, total).
+    ''' </summary>
+    Friend Function ScanSamples(ByVal setTypes As Action(Of Scanner), ByVal ParamArray astrFiles() As String) As (Report As String, Serious As String, Counters As String)
+        Dim strFolder = MakeFolder(astrFiles)
+        Dim frm = OpenScanner()
+        Try
+            If setTypes IsNot Nothing Then setTypes(frm)
+            ScanInFolderMode(frm, strFolder)
+            Return (ReadReport(), frm.txtSerious.Text, String.Join("|", frm.lblFolders.Text, frm.lblNormalfiles.Text, frm.lblSeriousFiles.Text, frm.lblDoubtfulFiles.Text, frm.lblTotalFiles.Text))
+        Finally
+            frm.Close()
+            Directory.Delete(strFolder, True)
+        End Try
+    End Function
+
+End Module
