@@ -41,12 +41,12 @@ start)
     ;;
 test)
     cd "$tests"
-    mono xunit.console.exe WebshellScanner.Tests.dll -noappdomain -parallel none | tee xunit.log
+    mono xunit.console.exe WebshellScanner.Tests.dll -noappdomain -parallel none | tee xunit.log || true
     # The runner's summary: "Total: N, Errors: N, Failed: N, Skipped: N".
-    sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\).*/\1 \2 \3/p' xunit.log | {
-        read -r total errors failed
-        echo "$((total - errors - failed)) passed, $((errors + failed)) failed"
-        [ "$((errors + failed))" -eq 0 ]
+    sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' xunit.log | {
+        read -r total errors failed skipped
+        echo "$((total - errors - failed - skipped)) passed, $((errors + failed)) failed, $skipped skipped"
+        [ "$total" -gt 0 ] && [ "$((errors + failed))" -eq 0 ]
     }
     ;;
 *)
