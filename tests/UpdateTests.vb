@@ -2,9 +2,8 @@ Imports System.Net
 Imports System.Text
 
 ''' <summary>
-''' The auto update against the update-site stand-in: the whole cycle through the program run as its
-''' own process (its boxes answered with xdotool), and CheckUpdate called from the test for the
-''' answers that have to be read.
+''' The auto update against the update-site stand-in: the program run as its own process, its boxes
+''' answered with xdotool, and CheckUpdate called from the test where no scanner process runs.
 ''' </summary>
 Public Class UpdateTests
     Implements IDisposable
