@@ -92,6 +92,49 @@ Public Class ScanTests
     End Sub
 
     <Fact>
+    Public Sub DriveScanGoesOnPastASubfolderWhoseFilesCannotBeRead()
+        ' A drive scan walks Linux's one root in the file system's order, so its ScanFolder is
+        ' called on a sample folder; the first subfolder is deleted as it is counted.
+        Dim strShell = "<%Set s=Server.CreateObject(""WScr" & "ipt.Shell"")%>"
+        Dim strFolder = MakeFolder("a/shell.asp", strShell, "b/shell.asp", strShell, "c/shell.asp", strShell)
+        Dim strFirst = New DirectoryInfo(strFolder).GetDirectories()(0).FullName
+        Dim frm = OpenScanner()
+        Try
+            AddHandler frm.Scan, Sub(strAction)
+                                     If strAction = "Count" AndAlso Directory.Exists(strFirst) Then Directory.Delete(strFirst, True)
+                                 End Sub
+            Using dlg As New Dialogs(Function(f) DialogResult.OK)
+                GetType(Scanner).GetMethod("ScanFolder", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, {strFolder, "asp"})
+            End Using
+            Assert.Equal(2, frm.txtSerious.Text.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Length)
+        Finally
+            frm.Close()
+            Directory.Delete(strFolder, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AReportThatCannotBeWrittenIsShownAndTheControlsComeBack()
+        Dim strReport = Path.Combine(ProgramFolder, "Result.html")
+        Dim strFolder = MakeFolder("a.asp", "<% x %>")
+        Directory.CreateDirectory(strReport)
+        Dim frm = OpenScanner()
+        Try
+            Using dlg As New Dialogs(Function(f) If(f.GetType().Name = "MessageBoxForm", DialogResult.OK, DialogResult.Cancel))
+                ScanInFolderMode(frm, strFolder)
+                Assert.Contains(dlg.Texts, Function(t) t.Contains("""FormActions"""))
+            End Using
+            Assert.True(frm.btnScan.Enabled)
+            Assert.True(frm.btnExit.Enabled)
+            Assert.True(frm.rbtDrive.Enabled)
+        Finally
+            frm.Close()
+            Directory.Delete(strReport)
+            Directory.Delete(strFolder, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CancelButtonStopsAFolderScanAndRestoresFolderMode()
         Dim strFolder = MakeFolder("a.asp", "<% x %>", "sub/b.asp", "<% y %>")
         Dim frm = OpenScanner()

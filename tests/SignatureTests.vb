@@ -22,16 +22,20 @@ Public Class SignatureTests
             "encoded.asp", "<script language=""vbscript.encode"">x</script>",
             "method.asp", "<% conn.execute(sql) %>",
             "bare.asp", "execute(request(""x""))",
+            "dynamic.asp", "<% Server.Execute(Request(""page"")) %>",
+            "literal.asp", "<% Server.Execute(""page.asp"") %>",
             "include.asp", "<!--#include file=""x.txt""-->",
             "include_ok.asp", "<!--#include file=""x.asp""-->",
             "UPPER.ASP", "<% Set a = CreateObject(""She" & "ll.Application"") %>")
 
         AssertSerious(result.Serious, "component.asp", "writer.asp", "encoded.asp", "UPPER.ASP")
-        Assert.Equal("合计文件夹: 0|需要扫描文件: 10|严重可疑文件: 4|所有可疑文件: 7|合计文件: 10", result.Counters)
+        Assert.Equal("合计文件夹: 0|需要扫描文件: 12|严重可疑文件: 4|所有可疑文件: 8|合计文件: 12", result.Counters)
         Assert.Empty(RowsFor(result.Report, "catalog.asp"))
         Assert.Contains("codepage=65000", RowsFor(result.Report, "utf7.asp").Single())
         Assert.Empty(RowsFor(result.Report, "method.asp"))
         Assert.Contains("cuteGlobal()", RowsFor(result.Report, "bare.asp").Single())
+        Assert.Contains("Server.Ex" & "ecute", RowsFor(result.Report, "dynamic.asp").Single())
+        Assert.Empty(RowsFor(result.Report, "literal.asp"))
         Assert.Contains("include异常文件", RowsFor(result.Report, "include.asp").Single())
         Assert.Empty(RowsFor(result.Report, "include_ok.asp"))
     End Sub

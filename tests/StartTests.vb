@@ -42,4 +42,23 @@ Public Class StartTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ANonAdministratorIsToldAndTheProgramCloses()
+        Dim strProgram = MakeFolder()
+        For Each strFile In Directory.GetFiles(ProgramFolder)
+            File.Copy(strFile, Path.Combine(strProgram, Path.GetFileName(strFile)))
+        Next
+        Dim prc = Process.Start(New ProcessStartInfo("setpriv", "--reuid=nobody --regid=nogroup --clear-groups mono " & Path.Combine(strProgram, "WebshellScanner.exe")) With {.UseShellExecute = False})
+        Try
+            ' The box is titled as the program, the main window goes on with " Version" (xdotool's
+            ' pattern matches no Chinese).
+            Dim strWindow = UpdateTests.Xdotool("search --sync --onlyvisible --name ""^Webshell[^ ]*$""").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).First()
+            UpdateTests.Xdotool("windowfocus --sync " & strWindow & " key --delay 200 Return")
+            Assert.True(prc.WaitForExit(30000))
+        Finally
+            If Not prc.HasExited Then prc.Kill()
+            Directory.Delete(strProgram, True)
+        End Try
+    End Sub
+
 End Class

@@ -70,7 +70,7 @@ Public Class UpdateTests
     End Function
 
     ''' <summary>Runs xdotool on the test display; its output, or Nothing when it found nothing in time.</summary>
-    Private Shared Function Xdotool(ByVal strArguments As String) As String
+    Friend Shared Function Xdotool(ByVal strArguments As String) As String
         Dim prc = Process.Start(New ProcessStartInfo("xdotool", strArguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim strOutput = prc.StandardOutput.ReadToEndAsync()
         If Not prc.WaitForExit(30000) Then prc.Kill()

@@ -21,6 +21,8 @@ Partial Friend Class Scanner
         Try
             If Not UserIsAdministrator Then
                 MessageBox.Show("You must be logged as a user with Administrator privilegesto run this program. " & vbCrLf & AppTitle & " will now close.", AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Me.Close()
+                Exit Sub
             End If
 
             intMajorVersion = AppMajorVersion.ToString

@@ -151,14 +151,18 @@ Partial Friend Class Scanner
 
                     Dim objWrite As StreamWriter
                     ' False means overwrite, so every scan replaces Result.html in the application
-                    ' folder. If that folder is not writable, the exception jumps to the Catch
-                    ' below and none of the controls after this point are re-enabled.
-                    objWrite = My.Computer.FileSystem.OpenTextFileWriter(My.Application.Info.DirectoryPath & "\Result.html", False, System.Text.Encoding.GetEncoding("gb2312"))
+                    ' folder. If that folder is not writable, the error is shown and the controls
+                    ' below are still re-enabled.
+                    Try
+                        objWrite = My.Computer.FileSystem.OpenTextFileWriter(My.Application.Info.DirectoryPath & "\Result.html", False, System.Text.Encoding.GetEncoding("gb2312"))
 
-                    objWrite.WriteLine(Result)
+                        objWrite.WriteLine(Result)
 
-                    objWrite.WriteLine(ControlChars.CrLf)
-                    objWrite.Close()
+                        objWrite.WriteLine(ControlChars.CrLf)
+                        objWrite.Close()
+                    Catch ex As Exception
+                        MessageBox.Show("在程序中发现一个未知的错误 " & Chr(34) & "FormActions" & Chr(34) & vbNewLine & vbNewLine & "系统返回下列信息:" & vbNewLine & "源盘: " & ex.Source & vbNewLine & "描述: " & ex.Message, Info.AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    End Try
 
 
                     'REST SOME PROPERTIES
@@ -283,6 +287,9 @@ Partial Friend Class Scanner
             rbtDrive.Enabled = True
             btnExit.Enabled = True
             ExitToolStripMenuItem.Enabled = True
+            ' The mode flags follow the controls, so the scan's end restores drive mode too.
+            mblnScanDrive = True
+            mblnScanFolder = False
             ClearForm()
             mblnCancel = True
 

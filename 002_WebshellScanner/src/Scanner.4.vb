@@ -205,12 +205,11 @@ Partial Friend Class Scanner
     End Sub
 
     ''' <summary>
-    ''' The text box is enabled on every change, including unchecking. Nothing in this handler
-    ''' disables it.
+    ''' The text box is enabled while the box is checked.
     ''' </summary>
     Private Sub chkOther_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkOther.CheckedChanged
         'Kick off form events for a check box
-        txtOthertype.Enabled = True
+        txtOthertype.Enabled = chkOther.Checked
     End Sub
 
     ''' <summary>

@@ -312,8 +312,15 @@ Partial Friend Class Scanner
 
 					' Only scan through folders and files if the user selected the option
 					If mblnScanDrive = True Then
+						' A folder whose files cannot be listed gets no files here; the recursive
+						' call below reports it, and this loop goes on with the next sibling.
+						Try
+							arrFilesInRoot = IO.Directory.GetFiles(objFolder.FullName)
+						Catch ex
+							arrFilesInRoot = New String() {}
+						End Try
 						' Enumerate the files in the current folder
-						For Each strFile In (IO.Directory.GetFiles(objFolder.FullName))
+						For Each strFile In arrFilesInRoot
 							' Keep the UI from going non responsive
 							Application.DoEvents()
 							' Reset variables

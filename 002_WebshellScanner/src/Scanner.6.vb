@@ -17,13 +17,12 @@ Partial Friend Class Scanner
         ' unchanged.
         isDoubtful = 0
         isSerious = 0
-        Dim filetxtreader As StreamReader
-        filetxtreader = New StreamReader(FilePath, Encoding.Default)
-        ' The whole file is lowercased here, so every literal needle below is passed through
-        ' LCase. NUL characters are stripped, so text saved as UTF-16 and read with the ANSI code
-        ' page (Encoding.Default) still reads as one string, e.g. "e\0v\0a\0l\0" becomes "eval".
-        filetxt = LCase(Replace(filetxtreader.ReadToEnd().ToString(), vbNullChar, ""))
-        filetxtreader.Close()
+        Using filetxtreader As New StreamReader(FilePath, Encoding.Default)
+            ' The whole file is lowercased here, so every literal needle below is passed through
+            ' LCase. NUL characters are stripped, so text saved as UTF-16 and read with the ANSI code
+            ' page (Encoding.Default) still reads as one string, e.g. "e\0v\0a\0l\0" becomes "eval".
+            filetxt = LCase(Replace(filetxtreader.ReadToEnd().ToString(), vbNullChar, ""))
+        End Using
         ' An empty file, or one made only of NUL characters, adds no rows and leaves both flags at
         ' 0.
         If Len(filetxt) > 0 Then
@@ -152,9 +151,10 @@ Partial Friend Class Scanner
                     isDoubtful = 1
                 End If
 
-                ' A double quote right after the opening parenthesis fails "[^""]", so
-                ' Server.Execute("page.asp") with a literal path is not reported.
-                strRegex = "Server.(Execute|Transfer)([ \t]*|\()[^""]\)"
+                ' A double quote right after the opening parenthesis fails "[^""\s]", so
+                ' Server.Execute("page.asp") with a literal path is not reported; a variable or
+                ' Request(...) is.
+                strRegex = "Server.(Execute|Transfer)[ \t]*\([ \t]*[^""\s][^)]*\)"
 
                 Dim re11 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
                 If re11.IsMatch(filetxt) = True Then

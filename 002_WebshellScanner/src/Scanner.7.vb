@@ -98,7 +98,7 @@ Partial Friend Class Scanner
                 If objDriveInfo.DriveType = DriveType.Network Then
                     lblVolumeInfo.Text = "当前共享信息:  (驱动盘符: " + mstrDrive + "   磁盘卷标: " + objDriveInfo.VolumeLabel + ")"
                 Else
-                    lblVolumeInfo.Text = "当前共享信息:  (驱动盘符: " + mstrDrive + "   磁盘卷标: " + objDriveInfo.VolumeLabel + ")"
+                    lblVolumeInfo.Text = "当前卷信息:  (驱动盘符: " + mstrDrive + "   磁盘卷标: " + objDriveInfo.VolumeLabel + ")"
                 End If
 
             Else
@@ -215,7 +215,7 @@ Partial Friend Class Scanner
                 ' lives beside the executable.
                 objTextWriter = My.Computer.FileSystem.OpenTextFileWriter( _
                       My.Application.Info.DirectoryPath & _
-                      "\" & "Path.log", True, System.Text.Encoding.ASCII)
+                      "\" & "Path.log", True, System.Text.Encoding.UTF8)
                 objTextWriter.WriteLine(strType + ": " + strName)
                 objTextWriter.WriteLine("Has a length of " & intLength.ToString)
                 objTextWriter.WriteLine("Which exceeds the allowed length of " & strOutIt & " characters.")
