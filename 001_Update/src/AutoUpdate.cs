@@ -30,8 +30,8 @@ namespace Update {
 
             bool updaterStarted = false;
             try {
-                System.Net.WebClient client = new System.Net.WebClient();
-                System.IO.StreamReader reader = new System.IO.StreamReader(client.OpenRead(remoteDir + versionFile));
+                using System.Net.WebClient client = new System.Net.WebClient();
+                using System.IO.StreamReader reader = new System.IO.StreamReader(client.OpenRead(remoteDir + versionFile));
                 string versionInfo = reader.ReadToEnd();
                 reader.Close();
                 if (!string.IsNullOrEmpty(versionInfo)) {
