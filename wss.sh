@@ -41,7 +41,9 @@ start)
     ;;
 test)
     cd "$tests"
-    mono xunit.console.exe WebshellScanner.Tests.dll -noappdomain -parallel none | tee xunit.log || true
+    # Into a file, not a pipe: a program a failed test leaves running must not hold the run open.
+    mono xunit.console.exe WebshellScanner.Tests.dll -noappdomain -parallel none > xunit.log 2>&1 || true
+    cat xunit.log
     # The runner's summary: "Total: N, Errors: N, Failed: N, Skipped: N".
     sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' xunit.log | {
         read -r total errors failed skipped

@@ -73,7 +73,10 @@ Public Class UpdateTests
     Friend Shared Function Xdotool(ByVal strArguments As String) As String
         Dim prc = Process.Start(New ProcessStartInfo("xdotool", strArguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim strOutput = prc.StandardOutput.ReadToEndAsync()
-        If Not prc.WaitForExit(30000) Then prc.Kill()
+        If Not prc.WaitForExit(30000) Then
+            prc.Kill()
+            prc.WaitForExit()
+        End If
         Return If(prc.ExitCode = 0, strOutput.Result, Nothing)
     End Function
 
