@@ -42,7 +42,16 @@ start)
 test)
     cd "$tests"
     # Into a file, not a pipe: a program a failed test leaves running must not hold the run open.
-    mono xunit.console.exe WebshellScanner.Tests.dll -noappdomain -parallel none > xunit.log 2>&1 || true
+    # Under load Mono here now and then can't open the display, or crashes or hangs in its drawing
+    # library. Such a run (no summary, or "Could not open display") is run once more, after what it
+    # left behind: the programs and site the tests started, and the report made a folder.
+    for attempt in 1 2; do
+        rm -rf Result.html
+        timeout 600 mono xunit.console.exe WebshellScanner.Tests.dll -noappdomain -parallel none > xunit.log 2>&1 || true
+        grep -q "Total: " xunit.log && ! grep -q "Could not open display" xunit.log && break
+        pkill -f "/wss-[0-9a-f]{32}/" || true
+        [ "$attempt" = 2 ] || { cat xunit.log; echo "Mono failed on this host; running the tests once more."; }
+    done
     cat xunit.log
     # The runner's summary: "Total: N, Errors: N, Failed: N, Skipped: N".
     sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' xunit.log | {

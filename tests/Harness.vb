@@ -35,15 +35,32 @@ Friend Module Harness
     ''' <summary>
     ''' Opens the Scanner form as the program opens it and waits for its update check, which has no
     ''' update site in the tests, to report its failure; the box is answered and its text kept.
+    ''' Mono's drawing library is not safe for two threads at once: earlier forms are finalized
+    ''' first, the check's request is held until the form is shown, and this thread handles no
+    ''' messages while the box is up on the check's thread.
     ''' </summary>
     Friend Function OpenScanner(ByRef strUpdateBox As String) As Scanner
-        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:9")
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+        Dim lsnProxy As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        lsnProxy.Start()
+        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & CType(lsnProxy.LocalEndpoint, IPEndPoint).Port)
         Dim frm As New Scanner()
-        Using dlg As New Dialogs(Function(f) DialogResult.OK)
-            frm.Show()
-            WaitFor(Function() dlg.Texts.Count > 0)
-            strUpdateBox = dlg.Texts(0)
-        End Using
+        frm.Show()
+        lsnProxy.AcceptTcpClient().Close()
+        lsnProxy.Stop()
+        Dim frmBox As Form = Nothing
+        Dim dtmEnd = Now.AddSeconds(60)
+        Do While frmBox Is Nothing
+            If Now > dtmEnd Then Throw New TimeoutException("The update check showed no box in time.")
+            Threading.Thread.Sleep(20)
+            frmBox = Application.OpenForms.Cast(Of Form)().ToArray().FirstOrDefault(Function(f) f.Modal)
+        Loop
+        strUpdateBox = Dialogs.TextOf(frmBox)
+        frmBox.Invoke(Sub() frmBox.DialogResult = DialogResult.OK)
+        Do While Application.OpenForms.Cast(Of Form)().ToArray().Contains(frmBox)
+            Threading.Thread.Sleep(20)
+        Loop
         Return frm
     End Function
 
