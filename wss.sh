@@ -6,7 +6,7 @@
 # installs the Internet Explorer stand-in. Without a display it starts Xvfb (left running, :77).
 set -euo pipefail
 cd "$(dirname "$0")"
-program=$PWD/002_WebshellScanner/src/bin/Release/net48
+program=$PWD/WebshellScanner/bin/Release/net48
 tests=$PWD/tests/bin/Release/net48
 export MONO_IOMAP=all
 
