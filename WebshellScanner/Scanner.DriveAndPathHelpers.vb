@@ -34,7 +34,7 @@ Partial Friend Class Scanner
     ''' per unit step. Values between the ranges (e.g. 1023.5) and negatives match no Case and
     ''' return an empty string.
     ''' </summary>
-    Private Function FormatBytes(ByVal lngBytes As Double) As String
+    Private Function FormatBytes(ByVal dblBytes As Double) As String
 
         ' Assigning the Double quotient to this Long rounds to the nearest whole number, ties to
         ' even. For example, 1,572,864 bytes is 1.5 MB and shows as "2 MB", while 2.5 GB shows as
@@ -43,22 +43,22 @@ Partial Friend Class Scanner
 
         Try
 
-            Select Case lngBytes
+            Select Case dblBytes
                 Case Is >= 1073741824.0
                     'Format for Gigabytes
-                    lngTempValue = lngBytes / 1024.0 / 1024.0 / 1024.0
+                    lngTempValue = dblBytes / 1024.0 / 1024.0 / 1024.0
                     Return FormatNumber(lngTempValue, 0) & " GB"
                 Case 1048576.0 To 1073741823.0
                     'Format for Megabytes
-                    lngTempValue = lngBytes / 1024.0 / 1024.0
+                    lngTempValue = dblBytes / 1024.0 / 1024.0
                     Return FormatNumber(lngTempValue, 0) & " MB"
                 Case 1024.0 To 1048575.0
                     'Format for Kilobytes
-                    lngTempValue = lngBytes / 1024.0
+                    lngTempValue = dblBytes / 1024.0
                     Return FormatNumber(lngTempValue, 0) & " KB"
                 Case 0.0 To 1023.0
                     'Format for Bytes
-                    lngTempValue = lngBytes
+                    lngTempValue = dblBytes
                     Return FormatNumber(lngTempValue, 0) & " bytes"
                 Case Else
                     Return ""

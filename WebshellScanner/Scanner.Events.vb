@@ -31,7 +31,7 @@ Partial Friend Class Scanner
     'FORM CLOSING
     '==============
 
-    Private Sub DriveScanner_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Scanner_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         ' Closing runs for both Exit paths, because each calls Me.Close. The timer and the scan
         ' picture are released here.
         aTimer.Dispose()
@@ -357,7 +357,7 @@ Partial Friend Class Scanner
         End Try
     End Sub
     'scan菜单单击事件
-    Private Sub GoscanToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles GoscanToolStripMenuItem.Click
+    Private Sub GoscanToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles GoscanToolStripMenuItem.Click
         Try
             WMScan()
         Catch ex As Exception

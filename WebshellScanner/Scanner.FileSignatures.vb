@@ -77,8 +77,8 @@ Partial Friend Class Scanner
 
                 strRegex = "\bLANGUAGE\s*=\s*[""]?\s*(vbscript|jscript|javascript).encode\b"
 
-                Dim re1 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re1.IsMatch(filetxt) = True Then
+                Dim reEncodedScript As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reEncodedScript.IsMatch(filetxt) = True Then
 
                     Result = Result + "<tr><td>" + Temp + "</td><td>" + "(vbscript|jscript|javascript).Encode" + "</td><td><font color=red>似乎脚本被加密了，一般ASP文件是不会加密的" + "</font></td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     Snum = Snum + 1
@@ -90,8 +90,8 @@ Partial Friend Class Scanner
 
                 strRegex = "\bEval\b"
 
-                Dim re4 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re4.IsMatch(filetxt) = True Then
+                Dim reAspEval As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reAspEval.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>" + "Ev" + "al" + "</td><td>e" + "val()函数可以执行任意ASP代码，被一些后门利用。其形式一般是：ev" + "al(X)<br>但是javascript代码中也可以使用，有可能是误报。</td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
@@ -101,32 +101,32 @@ Partial Friend Class Scanner
                 ' top of the file.
                 strRegex = "[^.]\bExecute(Global)?\b"
 
-                Dim re5 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re5.IsMatch(filetxt) = True Then
+                Dim reExecute As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reExecute.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>Exec" + "ute()或者Exe" + "cuteGlobal()</td><td><font color=blue>该函数可以执行任意ASP代码，被一些后门利用。其形式一般是：ex" + "ecute(X)" + "</font><br></td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
 
                 strRegex = "\.ExecuteStatement\b"
 
-                Dim re6 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re6.IsMatch(filetxt) = True Then
+                Dim reExecuteStatement As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reExecuteStatement.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>" + ".Exec" + "uteStatement</td><td>发现MSScriptControl.ScriptControl的.Execut" + "eStatement函数<br></td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
 
                 strRegex = "\.(Open|Create)TextFile\b"
 
-                Dim re7 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re7.IsMatch(filetxt) = True Then
+                Dim reTextFile As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reTextFile.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>" + ".Crea" + "teTextFile|.O" + "penTextFile</td><td>使用了FSO的CreateTextFile|OpenTextFile函数读写文件</td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
 
                 strRegex = "\.SaveToFile\b"
 
-                Dim re8 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re8.IsMatch(filetxt) = True Then
+                Dim reSaveToFile As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reSaveToFile.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>" + ".Sa" + "veToFile</td><td>使用了Stream或者JMail的SaveToFile函数写文件</td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
@@ -135,8 +135,8 @@ Partial Friend Class Scanner
                 ' reported only by the check above.
                 strRegex = "\.Save(As)?\b"
 
-                Dim re9 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re9.IsMatch(filetxt) = True Then
+                Dim reSave As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reSave.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>" + ".Sa" + "ve或者.Sa" + "veAs</td><td>使用了Save或SaveAs函数写文件</td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
@@ -145,8 +145,8 @@ Partial Friend Class Scanner
                 ' therefore does not match, because a dot follows "server".
                 strRegex = "set\s*.*\s*=\s*server\s"
 
-                Dim re10 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re10.IsMatch(filetxt) = True Then
+                Dim reSetServer As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reSetServer.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>" + "Set xxx=Se" + "rver</td><td>发现Set xxx=Server，请管理员仔细检查是否调用.execute" + "<br></td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
@@ -156,30 +156,30 @@ Partial Friend Class Scanner
                 ' Request(...) is.
                 strRegex = "Server.(Execute|Transfer)[ \t]*\([ \t]*[^""\s][^)]*\)"
 
-                Dim re11 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re11.IsMatch(filetxt) = True Then
+                Dim reServerExecute As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reServerExecute.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>" + "Server.Ex" + "ecute</td><td>发现Server.e" + "xecute()函数执行的文件。请管理员自行检查" + "<br></td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
 
                 strRegex = "\.Run\b"
-                Dim re2 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re2.IsMatch(filetxt) = True Then
+                Dim reRun As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reRun.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>" + ".Ru" + "n</td><td>发现 WScript 的 Run 函数" + "<br></td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
 
                 ' "\b" stops ".execute" and ".executestatement" from being counted here again.
                 strRegex = "\.Exec\b"
-                Dim re1_2 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re1_2.IsMatch(filetxt) = True Then
+                Dim reExec As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reExec.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>" + ".Ex" + "ec</td><td>发现 WScript 的 Exec 函数" + "<br></td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
 
                 strRegex = "\.ShellExecute\b"
-                Dim re3 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re3.IsMatch(filetxt) = True Then
+                Dim reShellExecute As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reShellExecute.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>" + ".ShellE" + "xecute</td><td>发现 Application 的 ShellExecute 函数" + "<br></td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
@@ -187,8 +187,8 @@ Partial Friend Class Scanner
                 ' "\b" excludes ".createtextfile" and ".createobject". Only a call named exactly
                 ' Create is reported.
                 strRegex = "\.Create\b"
-                Dim re2_2 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re2_2.IsMatch(filetxt) = True Then
+                Dim reCreate As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reCreate.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>" + ".Crea" + "te</td><td>发现 Create 函数" + "<br></td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
@@ -196,8 +196,8 @@ Partial Friend Class Scanner
                 ' The negative lookahead is tested at each character of the extension. "x.txt" is
                 ' reported, while "x.asp", "x.asa" and "x.inc" are not.
                 strRegex = "\<\!\-\-\s*\#include\s*file\s*=\s*("")?[^\s]*\.((?!asp|asa|inc)\w)+\s*("")?\s*\-\-\>"
-                Dim re4_2 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re4_2.IsMatch(filetxt) = True Then
+                Dim reInclude As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reInclude.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>" + "include异常文件" + "</td><td>" + "<font color=blue>asp中的包含文件一般为asp、asa或者inc，否则极有可能是shell。" + "</blue><br></td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
@@ -261,8 +261,8 @@ Partial Friend Class Scanner
                 ' file also matches the plain eval check below, so it gets two rows.
                 strRegex = "\bEval\s*" & "\(" & "\s*(base64_decode|gzinflate|gzuncompress|str_rot13)\b"
 
-                Dim re1_4 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re1_4.IsMatch(filetxt) = True Then
+                Dim reEncodedEval As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reEncodedEval.IsMatch(filetxt) = True Then
 
                     Result = Result + "<tr><td>" + Temp + "</td><td>" + "base64_decode|gzinflate|gzuncompress|str_rot13" + "</td><td><font color=red>" + "似乎脚本被加密了，一般PHP文件是不会加密的" + "</font></td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     Snum = Snum + 1
@@ -275,8 +275,8 @@ Partial Friend Class Scanner
                 ' marks the file doubtful.
                 strRegex = "\bEval\b"
 
-                Dim re1_3 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re1_3.IsMatch(filetxt) = True Then
+                Dim rePhpEval As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If rePhpEval.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>" + "Ev" + "al" + "</td><td>e" + "val()函数可以执行任意PHP代码，被一些后门利用。其形式一般是：ev" + "al(X)<br>但是javascript代码中也可以使用，有可能是误报。</td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
@@ -286,24 +286,24 @@ Partial Friend Class Scanner
 
                 ' Everything between "preg_replace" and "/e" must be free of whitespace, as in
                 ' preg_replace("/test/e",...). A space before the modifier prevents a match.
-                Dim re2_6 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re2_6.IsMatch(filetxt) = True Then
+                Dim rePregReplace As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If rePregReplace.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>包含危险函数" + "preg_replace+/e" + "</td><td>" + "preg_replace+/e可以执行任意PHP代码，可能是程序漏洞或者恶意后门程序。" + "</td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
 
                 strRegex = "\b(assert|call_user_func|call_user_func_array|create_function)\b"
 
-                Dim re2_7 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re2_7.IsMatch(filetxt) = True Then
+                Dim reCodeFunctions As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reCodeFunctions.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>包含危险函数" + "assert、call_user_func、call_user_func_array、create_function" + "</td><td>assert、call_user_func、call_user_func_array、create_function等函数可以执行任意PHP代码，有可能是程序漏洞或者后门程序，由于程序中可能会遇到，所以有可能是误报。" + "</td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If
 
                 strRegex = "\b(system|exec|shell_exec|popen|proc_open|passthru|pcntl_exec)\b"
 
-                Dim re2_5 As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
-                If re2_5.IsMatch(filetxt) = True Then
+                Dim reCommandFunctions As Regex = New Regex(strRegex, RegexOptions.IgnoreCase)
+                If reCommandFunctions.IsMatch(filetxt) = True Then
                     Result = Result + "<tr><td>" + Temp + "</td><td>包含危险函数" + "system、exec、shell_exec、popen、proc_open、passthru、pcntl_exec" + "</td><td>system、exec、shell_exec、popen、proc_open、passthru等函数可以执行任意系统命令，被一些后门利用。由于程序中可能会遇到，所以有可能是误报。" + "</td><td>" & GetDateCreate(FilePath) & "<br>" & GetDateModify(FilePath) & "</td></tr>"
                     isDoubtful = 1
                 End If

@@ -138,9 +138,9 @@ Partial Friend Class Scanner
             GetDriveInfo(mstrDrive)
 
             'Check version
-            Dim t4 As Threading.Thread = New Threading.Thread(AddressOf Checkversion)
+            Dim updateThread As Threading.Thread = New Threading.Thread(AddressOf Checkversion)
             ' Checkversion runs on its own thread, so Load returns without waiting for it.
-            t4.Start()
+            updateThread.Start()
 
         Catch ex As System.Exception
             ' Any exception during load ends here; the form still opens, without the steps after
