@@ -46,12 +46,12 @@ Partial Friend Class Scanner
 				' compared below when sizing the progress bar.
 				GetDriveType(strRoot)
 				For Each strFile In arrFilesInRoot
-					strFileName = IO.Path.GetFileName(strFile.ToString)
+					strFileName = IO.Path.GetFileName(strFile)
 					strFileExt = ReturnExt(strFile)
 					intLength = strFileName.Length
 					If intLength > mintAllowedLength Then
 						' Overlong names are only reported. The file is still checked and counted.
-						ReportError("File", intLength, strFile.ToString, strFileName)
+						ReportError("File", intLength, strFile, strFileName)
 					End If
 					Application.DoEvents()
 					Try

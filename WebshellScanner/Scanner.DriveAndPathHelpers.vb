@@ -87,7 +87,7 @@ Partial Friend Class Scanner
                 If objDriveInfo.TotalSize > 0 Then
                     ' The TotalSize > 0 guard keeps this division from running on a zero-size
                     ' volume.
-                    strPercentFree = CStr(FormatNumber((objDriveInfo.TotalFreeSpace / objDriveInfo.TotalSize) * 100.0, 0)) & "%"
+                    strPercentFree = FormatNumber((objDriveInfo.TotalFreeSpace / objDriveInfo.TotalSize) * 100.0, 0) & "%"
                 Else
                     strPercentFree = "0%"
                 End If
@@ -246,9 +246,7 @@ Partial Friend Class Scanner
                          ControlChars.CrLf & _
                          "Path: " & strPath, Info.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Error)
 
-                ' DialogResult.Cancel and MsgBoxResult.Cancel share the value 2, so this
-                ' comparison matches the Cancel button.
-                If intResponse = MsgBoxResult.Cancel Then
+                If intResponse = DialogResult.Cancel Then
                     ' Cancel stops the whole scan, not just this warning.
                     StopScan()
                     Exit Sub

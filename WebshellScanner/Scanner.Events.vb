@@ -18,9 +18,7 @@ Partial Friend Class Scanner
     Public Sub Checkversion() '版本检测
         Dim strOption As String = Command() '获取命令行
         Dim Upd As New Update.AutoUpdate  '引用Update文件
-        Dim GetSiteUp As String
-        GetSiteUp = "http://update.talmetec.example/"
-        If (Upd.CheckUpdate(strOption, GetSiteUp)) Then
+        If (Upd.CheckUpdate(strOption, "http://update.talmetec.example/")) Then
             Me.Dispose()
             Application.Exit()
         End If
@@ -73,14 +71,10 @@ Partial Friend Class Scanner
     ''' With no As clause the DateTime comes back boxed as Object. The time is local time.
     ''' </summary>
     Public Function GetDateModify(ByVal filepath As String)
-        Dim datemod As DateTime
-        datemod = System.IO.File.GetLastWriteTime(filepath)
-        Return datemod
+        Return System.IO.File.GetLastWriteTime(filepath)
     End Function
     Public Function GetDateCreate(ByVal filepath As String)
-        Dim datecreate As DateTime
-        datecreate = System.IO.File.GetCreationTime(filepath)
-        Return datecreate
+        Return System.IO.File.GetCreationTime(filepath)
     End Function
     ''' <summary>
     ''' Single dispatcher for UI updates, keyed by the action string. An unknown action matches no
@@ -247,8 +241,7 @@ Partial Friend Class Scanner
                 ReportError("Path", 255, mstrCurrentPath, mstrCurrentPath)
                 dlgResult = MessageBox.Show("路径: " & Chr(34) & mstrCurrentPath & vbNewLine & _
                                             vbNewLine & mstrCurrentPath & vbNewLine & _
-                                            vbNewLine & "Exceeds the Windows allowed path length of " & _
-                                            (255).ToString, _
+                                            vbNewLine & "Exceeds the Windows allowed path length of 255", _
                                             Info.AppTitle, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation)
                 ' OK lets the scan go on with the long path; Cancel stops it through StopScan.
                 If dlgResult = DialogResult.Cancel Then

@@ -15,9 +15,6 @@ Partial Friend Class Scanner
 
     Private Sub Scanner_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim intMajorVersion As String
-        Dim intMinorVersion As String
-
         Try
             If Not UserIsAdministrator Then
                 MessageBox.Show("You must be logged as a user with Administrator privilegesto run this program. " & vbCrLf & AppTitle & " will now close.", AppTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -25,10 +22,8 @@ Partial Friend Class Scanner
                 Exit Sub
             End If
 
-            intMajorVersion = AppMajorVersion.ToString
-            intMinorVersion = AppMinorVersion.ToString
             ' Set up the caption for the Form, label and debug.
-            Me.Text = AppTitle & " Version " & intMajorVersion & "." & intMinorVersion
+            Me.Text = AppTitle & " Version " & AppMajorVersion & "." & AppMinorVersion
 
             lblTitle.Text = Me.Text
 

@@ -128,7 +128,6 @@ Partial Friend Class Scanner
 
     Dim DimFileExt As String = ""
     Dim filetxt As String = ""
-    Dim temp As String = ""
     Dim Result As String = ""
     ''' <summary>
     ''' Ext is Nothing until assigned, so reading it before that fails.
