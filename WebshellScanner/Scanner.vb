@@ -13,10 +13,6 @@ Partial Friend Class Scanner
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    ''' <summary>
-    ''' With WithEvents, Handles clauses attach automatically, and assigning a new object to one of
-    ''' these fields moves the handlers to it.
-    ''' </summary>
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
     Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -89,9 +85,6 @@ Partial Friend Class Scanner
     Private isDoubtful As Boolean = False '存在可疑文件
     Private isSerious As Boolean = False '存在严重可疑文件
 
-    ''' <summary>
-    ''' These counters start at zero for each new form instance.
-    ''' </summary>
     Private mintAllowedLength As Integer
     Private mintDoubtfulFiles As Integer '可疑文件
     Private mintCount As Integer
@@ -114,24 +107,13 @@ Partial Friend Class Scanner
     Private mstrSelectedFolder As String
     Private mstrVolumeName As String
     Public Event Scan As ScanEventHandler
-    ''' <summary>
-    ''' System.Timers.Timer raises Elapsed on a thread-pool thread unless SynchronizingObject is
-    ''' set, so a handler that touches controls must marshal to the UI thread with Invoke.
-    ''' </summary>
     Private aTimer As New Timers.Timer
-    ''' <summary>
-    ''' These arrays are Nothing until sized or assigned, so indexing them first throws
-    ''' NullReferenceException.
-    ''' </summary>
     Dim mstrDriveInfo(,) As String
     Dim mstrDriveArray() As String
 
     Dim DimFileExt As String = ""
     Dim filetxt As String = ""
     Dim Result As String = ""
-    ''' <summary>
-    ''' Ext is Nothing until assigned, so reading it before that fails.
-    ''' </summary>
     Dim Ext As Array
     Dim i As Integer
     Dim Serious As String = ""
@@ -142,27 +124,15 @@ Partial Friend Class Scanner
     Dim strRegex As String
     Dim StartTime As String
 
-    ''' <summary>
-    ''' Controls exist only after InitializeComponent, so any code here that touches a WithEvents
-    ''' field must come after this call.
-    ''' </summary>
     Public Sub New()
         InitializeComponent()
     End Sub
 
-    ''' <summary>
-    ''' With Just My Code on, the debugger steps over this method.
-    ''' </summary>
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        ' Dispose(False) comes from the finalizer, where managed objects may already be finalized,
-        ' so components is disposed only on the True path. It stays Nothing when the designer adds
-        ' nothing that needs it.
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
-        ' The base call runs last so the window handle and child controls are released after the
-        ' form's own resources.
         MyBase.Dispose(disposing)
     End Sub
 
