@@ -54,11 +54,11 @@ Friend Module Harness
         Do While frmBox Is Nothing
             If Now > dtmEnd Then Throw New TimeoutException("The update check showed no box in time.")
             Threading.Thread.Sleep(20)
-            frmBox = Application.OpenForms.Cast(Of Form)().ToArray().FirstOrDefault(Function(f) f.Modal)
+            frmBox = OpenFormsNow().FirstOrDefault(Function(f) f.Modal)
         Loop
         strUpdateBox = Dialogs.TextOf(frmBox)
         frmBox.Invoke(Sub() frmBox.DialogResult = DialogResult.OK)
-        Do While Application.OpenForms.Cast(Of Form)().ToArray().Contains(frmBox)
+        Do While OpenFormsNow().Contains(frmBox)
             Threading.Thread.Sleep(20)
         Loop
         Return frm
@@ -66,6 +66,19 @@ Friend Module Harness
 
     Friend Function OpenScanner() As Scanner
         Return OpenScanner(Nothing)
+    End Function
+
+    ''' <summary>
+    ''' The open forms; read again when another thread (the update check's) opens or closes one
+    ''' while they are read.
+    ''' </summary>
+    Friend Function OpenFormsNow() As Form()
+        Do
+            Try
+                Return Application.OpenForms.Cast(Of Form)().ToArray()
+            Catch ex As InvalidOperationException
+            End Try
+        Loop
     End Function
 
 End Module
@@ -93,7 +106,7 @@ Friend Class Dialogs
     End Function
 
     Private Sub mtmrPoll_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mtmrPoll.Tick
-        For Each frm In Application.OpenForms.Cast(Of Form)().ToArray()
+        For Each frm In OpenFormsNow()
             If Not frm.Modal OrElse frm.IsDisposed Then Continue For
             Dim dlgAnswer = mfncAnswer(frm)
             If dlgAnswer = DialogResult.None Then Continue For
