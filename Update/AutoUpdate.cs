@@ -1,18 +1,14 @@
 namespace Update {
     public class AutoUpdate {
-        [System.Diagnostics.DebuggerNonUserCode]
-        public AutoUpdate() {
-        }
-
         public bool CheckUpdate(ref string CommandLine, string RemotePath) {
             const string updatedMarker = "a&u*t*o#u@p!";
             const string versionFile = "Update.dat";
             string appName = System.Reflection.Assembly.GetEntryAssembly().GetName().Name;
             string remoteDir = RemotePath + appName + "/";
             string startupPath = System.Windows.Forms.Application.StartupPath;
-            CommandLine = Microsoft.VisualBasic.Strings.Replace(Microsoft.VisualBasic.Interaction.Command(), updatedMarker, "", 1, -1, Microsoft.VisualBasic.CompareMethod.Binary);
+            CommandLine = Microsoft.VisualBasic.Strings.Replace(Microsoft.VisualBasic.Interaction.Command(), updatedMarker, "");
 
-            if (Microsoft.VisualBasic.Strings.InStr(Microsoft.VisualBasic.Interaction.Command(), updatedMarker, Microsoft.VisualBasic.CompareMethod.Binary) > 0) {
+            if (Microsoft.VisualBasic.Strings.InStr(Microsoft.VisualBasic.Interaction.Command(), updatedMarker) > 0) {
                 try {
                     System.IO.File.Delete(startupPath + "\\Update.exe");
                     string oldFile = Microsoft.VisualBasic.FileSystem.Dir(startupPath + "\\*.old", Microsoft.VisualBasic.FileAttribute.Normal);
@@ -35,7 +31,7 @@ namespace Update {
                 string versionInfo = reader.ReadToEnd();
                 reader.Close();
                 if (!string.IsNullOrEmpty(versionInfo)) {
-                    string[] parts = Microsoft.VisualBasic.Strings.Split(versionInfo, "|", -1, Microsoft.VisualBasic.CompareMethod.Binary);
+                    string[] parts = Microsoft.VisualBasic.Strings.Split(versionInfo, "|");
                     if (IsNewerVersion(parts[0], System.Windows.Forms.Application.ProductVersion)) {
                         bool scannerRunning = false;
                         foreach (System.Diagnostics.Process process in System.Diagnostics.Process.GetProcesses()) {
@@ -45,27 +41,25 @@ namespace Update {
                             }
                         }
                         if (scannerRunning) {
-                            Microsoft.VisualBasic.MsgBoxResult answer = Microsoft.VisualBasic.Interaction.MsgBox("发现新版本，是否升级？", Microsoft.VisualBasic.MsgBoxStyle.YesNo | Microsoft.VisualBasic.MsgBoxStyle.Question, null);
+                            Microsoft.VisualBasic.MsgBoxResult answer = Microsoft.VisualBasic.Interaction.MsgBox("发现新版本，是否升级？", Microsoft.VisualBasic.MsgBoxStyle.YesNo | Microsoft.VisualBasic.MsgBoxStyle.Question);
                             if (answer == Microsoft.VisualBasic.MsgBoxResult.Yes) {
-                                string updaterArguments = string.Concat(new string[] {
-                                    System.Windows.Forms.Application.ExecutablePath, "|",
-                                    remoteDir, "|",
-                                    parts[1], "|",
-                                    updatedMarker, "|",
-                                    Microsoft.VisualBasic.Interaction.Command()
-                                });
+                                string updaterArguments = System.Windows.Forms.Application.ExecutablePath + "|" +
+                                    remoteDir + "|" +
+                                    parts[1] + "|" +
+                                    updatedMarker + "|" +
+                                    Microsoft.VisualBasic.Interaction.Command();
                                 client.DownloadFile(remoteDir + "Update.exe", startupPath + "\\Update.exe");
                                 System.Diagnostics.Process.Start(startupPath + "\\Update.exe", updaterArguments);
                                 updaterStarted = true;
                             }
                         } else {
-                            Microsoft.VisualBasic.Interaction.MsgBox("发现新版本，由于本机不支持.net环境，请去铱迅官网下载更新！", Microsoft.VisualBasic.MsgBoxStyle.Critical, null);
+                            Microsoft.VisualBasic.Interaction.MsgBox("发现新版本，由于本机不支持.net环境，请去铱迅官网下载更新！", Microsoft.VisualBasic.MsgBoxStyle.Critical);
                             System.Diagnostics.Process.Start("http://sales.talmetec.example/download.html");
                         }
                     }
                 }
             } catch (System.Exception ex) {
-                Microsoft.VisualBasic.Interaction.MsgBox("There was a problem runing the Auto Update.\rPlease Contact http://bbs.talmetec.example for help!\r" + ex.Message, Microsoft.VisualBasic.MsgBoxStyle.Critical, null);
+                Microsoft.VisualBasic.Interaction.MsgBox("There was a problem runing the Auto Update.\rPlease Contact http://bbs.talmetec.example for help!\r" + ex.Message, Microsoft.VisualBasic.MsgBoxStyle.Critical);
                 return false;
             }
             return updaterStarted;
@@ -76,7 +70,7 @@ namespace Update {
             if (System.Version.TryParse(remoteVersion, out remote) && System.Version.TryParse(currentVersion, out current)) {
                 return remote > current;
             }
-            return Microsoft.VisualBasic.CompilerServices.Operators.CompareString(remoteVersion, currentVersion, false) > 0;
+            return string.CompareOrdinal(remoteVersion, currentVersion) > 0;
         }
     }
 }
