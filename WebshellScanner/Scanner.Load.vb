@@ -33,19 +33,15 @@ Partial Friend Class Scanner
             ' Fill in drive combo list
             cboDrive.Items.Clear()
 
-            With Me
-                For mintCount = LBound(mstrDriveArray) To UBound(mstrDriveArray)
-                    cboDrive.Items.Add(mstrDriveArray(mintCount))
-                Next mintCount
-            End With
+            For mintCount = LBound(mstrDriveArray) To UBound(mstrDriveArray)
+                cboDrive.Items.Add(mstrDriveArray(mintCount))
+            Next mintCount
 
             cboMenuDrive.Items.Clear()
 
-            With Me
-                For mintCount = LBound(mstrDriveArray) To UBound(mstrDriveArray)
-                    cboMenuDrive.Items.Add(mstrDriveArray(mintCount))
-                Next mintCount
-            End With
+            For mintCount = LBound(mstrDriveArray) To UBound(mstrDriveArray)
+                cboMenuDrive.Items.Add(mstrDriveArray(mintCount))
+            Next mintCount
 
 
             ' Index 1 picks the second drive letter, so DrivesLetter must return at least two
